@@ -1120,9 +1120,9 @@ Public Class frmMain
             lblCheckingStatus.Text = "Restoring to default. Please wait..."
             lblCheckingStatus.Refresh()
             Me.Cursor = Cursors.WaitCursor
-            ' default.exe is started by bare name, while it was written to the startup folder.
-            ' Both must be the same directory for Shell to find it.
-            procID = Shell("default.exe", AppWinStyle.NormalFocus, True, -1)
+            ' default.exe is started by its full path in the startup folder, where it was written,
+            ' as in cmdYes_Click and cmdFlash_Click.
+            procID = Shell(Application.StartupPath & "\default.exe", AppWinStyle.NormalFocus, True, -1)
             Wait(5000)
         Catch
             lblCheckingStatus.ForeColor = Drawing.Color.Red
