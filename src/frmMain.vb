@@ -101,6 +101,7 @@ Public Class frmMain
         txtChecksum.Text = Mid(strNewButton1Hex, 17888, 40)
     End Sub
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
+        Call SaveNewFile()
     End Sub
 
     Private Sub cmdChecksum_Click(sender As Object, e As EventArgs) Handles cmdChecksum.Click
@@ -121,6 +122,7 @@ Public Class frmMain
         strChecksumHex = Hex(lngChecksum)
         lngChecksum = (Val("&H100") - Val("&H" & strChecksumHex)) And &HFF
         strChecksumHex = Hex(lngChecksum)
+        lblChecksum.Text = strChecksumHex
 
 
     End Sub
@@ -356,6 +358,12 @@ Public Class frmMain
     End Sub
 
     Private Sub cmdDebug_Click(sender As Object, e As EventArgs) Handles cmdDebug.Click
+        'Apply the chosen options to the loaded text, as cmdFlash_Click does, without flashing
+        Call InjectKeyStroke3(21177, txtDefaultMode.Text)
+        Call InjectKeyStroke3(21181, txtHEXorDEC.Text)
+        Call InjectKeyStroke3(21185, txtUSBInterval.Text)
+        Call InjectKeyStroke3(21189, txtReturn.Text)
+        Call Checksum3_40(21157, 21199)
     End Sub
 
     ''' <summary>
@@ -1056,11 +1064,15 @@ Public Class frmMain
         strDeviceVersion = strDeviceVersion & Chr(lngAsciiChar)
         lngAsciiChar = Val("&H" + Mid(strIdentifier, 19, 2))
         strDeviceVersion = strDeviceVersion & Chr(lngAsciiChar)
+        txtModelVersion.Text = strDeviceModel & " " & strDeviceVersion
 
         Beep()
     End Sub
 
     Private Sub cmdRunCheck_Click(sender As Object, e As EventArgs) Handles cmdRunCheck.Click
+        'Embed EXE resource file and run it, as cmdYes_Click does, leaving check.hex for Load Exported Hex
+        File.WriteAllBytes(Path.Combine(Application.StartupPath, "check.exe"), My.Resources.checkexe)
+        procID = Shell(Application.StartupPath & "\check.exe", AppWinStyle.NormalFocus, True, -1)
     End Sub
 
     ''' <summary>
