@@ -31,8 +31,7 @@ Public Class ConfigureTests
         Next
         Dim record = flashed(OptionLine)
         Assert.Equal({"03", "01", "12", "01"}, optionBytes.Select(Function(b) DataByte(record, b)))
-        Dim sum = Enumerable.Range(0, record.Length \ 2).Sum(Function(k) Convert.ToInt32(record.Substring(1 + 2 * k, 2), 16))
-        Assert.Equal(0, sum Mod 256)
+        Assert.Equal(0, ByteSum(record) Mod 256)
         Assert.Empty({"new.exe", "new.hex", "default.hex"}.Where(AddressOf File.Exists))
     End Sub
 

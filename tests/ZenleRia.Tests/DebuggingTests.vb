@@ -41,8 +41,7 @@ Public Class DebuggingTests
             Call New Driver("cmdYes", "cboDefaultMode=1", "cboHEXorDEC=1", "cboUSBInterval=4", "cboReturn=0", "cmdLoad", "cmdDebug").RunOn(form)
             Dim patched = Find(Of RichTextBox)(form, "rtfNewHexFile").Text
             Assert.Equal({"02", "01", "05", "00"}, {21178, 21182, 21186, 21190}.Select(Function(p) patched.Substring(p - 1, 2)))
-            Dim record = patched.Substring(21156, 43)
-            Assert.Equal(0, Enumerable.Range(0, 21).Sum(Function(k) Convert.ToInt32(record.Substring(1 + 2 * k, 2), 16)) Mod 256)
+            Assert.Equal(0, ByteSum(patched.Substring(21156, 43)) Mod 256)
             Assert.Equal(DefaultHex.Remove(21156, 43), patched.Remove(21156, 43))
         End Using
     End Sub

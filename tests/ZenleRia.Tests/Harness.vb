@@ -27,6 +27,11 @@ Module Harness
         Return form
     End Function
 
+    ' The sum of a record's bytes after its colon, checksum included: zero modulo 256 when it is right.
+    Function ByteSum(record As String) As Integer
+        Return Enumerable.Range(0, record.Length \ 2).Sum(Function(k) Convert.ToInt32(record.Substring(1 + 2 * k, 2), 16))
+    End Function
+
     Function Find(Of T As Control)(form As Form, name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
