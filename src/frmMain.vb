@@ -693,6 +693,10 @@ Public Class frmMain
             ' folder.
             procID = Shell(syspath, AppWinStyle.NormalFocus, True, -1)
             Wait(5000)
+            'Read HEX file after it has been unziped
+            ' A check.exe that leaves no check.hex is reported by the same Catch, which then stops,
+            ' as the failed read below does.
+            objIniFile = New StreamReader("check.hex")
         Catch
             lblCheckingStatus.Text = ""
             lblCheckingStatus.Refresh()
@@ -705,6 +709,8 @@ Public Class frmMain
             cmdDontKnow.Enabled = True
             cmdUpdateModule.Enabled = False
             cmdFlashDefault.Enabled = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
         'Kill EXE files
@@ -712,9 +718,6 @@ Public Class frmMain
             Kill("check.exe")
         Catch
         End Try
-
-        'Read HEX file after it has been unziped
-        objIniFile = New StreamReader("check.hex")
 
         strTextFile = ""
         strDeviceModel = ""
