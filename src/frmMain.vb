@@ -34,8 +34,8 @@ Public Class frmMain
     Private Sub LoadDefaultHexFile()
         ' Rebuilds the text with CRLF after every line, whatever endings default.hex uses, so the
         ' fixed offsets elsewhere count each line as its length plus two. default.hex is opened
-        ' relative to the current directory.
-        Dim objIniFile As New StreamReader("default.hex")
+        ' in the startup folder, where cmdFlash_Click writes it.
+        Dim objIniFile As New StreamReader(Path.Combine(Application.StartupPath, "default.hex"))
         Dim strContents As String
 
         Dim inputRec As String

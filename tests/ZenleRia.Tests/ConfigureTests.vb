@@ -20,9 +20,12 @@ Public Class ConfigureTests
         End Using
     End Sub
 
-    <Fact>
-    Sub UpdateFlashesTheFirmwareWithTheOptionsAndAFixedChecksum()
-        PlugIn(DefaultHex)
+    ' Started in its own folder, and from a shortcut that starts it in another.
+    <Theory>
+    <InlineData("")>
+    <InlineData("shortcut")>
+    Sub UpdateFlashesTheFirmwareWithTheOptionsAndAFixedChecksum(workingFolder As String)
+        PlugIn(DefaultHex, workingFolder)
         RunProgram("cmdYes", "cboDefaultMode=2", "cboHEXorDEC=1", "cboUSBInterval=11", "cboReturn=1", "cmdUpdateModule")
         Dim flashed = Lines(ModuleMemory()), shipped = Lines(DefaultHex)
         Assert.Equal(shipped.Length, flashed.Length)

@@ -8,14 +8,15 @@ Module Harness
     Public ReadOnly Folder As String = Application.StartupPath
     Public ReadOnly DefaultHex As String = File.ReadAllText(Path.Combine(Folder, "shipped", "default.hex"))
 
-    ' Plugs in a module whose memory is the text given; Nothing unplugs it.
-    Sub PlugIn(memory As String)
-        Environment.CurrentDirectory = Folder
+    ' Plugs in a module whose memory is the text given; Nothing unplugs it. The module sits in the
+    ' working folder: the program's own, or another under it when one is named.
+    Sub PlugIn(memory As String, Optional workingFolder As String = "")
+        Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Folder, workingFolder)).FullName
         If memory Is Nothing Then File.Delete("module.hex") Else File.WriteAllText("module.hex", memory)
     End Sub
 
     Function ModuleMemory() As String
-        Return File.ReadAllText(Path.Combine(Folder, "module.hex"))
+        Return File.ReadAllText("module.hex")
     End Function
 
     ' Opens the main window as the program makes it, in the program's folder.
@@ -36,11 +37,11 @@ Module Harness
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
 
-    ' Runs the program from its own start in a child process driven by the steps, which must end
-    ' it; gives the captions of the message boxes it showed.
+    ' Runs the program from its own start in the working folder, in a child process driven by the
+    ' steps, which must end it; gives the captions of the message boxes it showed.
     Function RunProgram(ParamArray steps As String()) As String
         Dim info As New ProcessStartInfo("mono", """" & GetType(Harness).Assembly.Location & """ --drive " & String.Join(" ", steps)) With {
-            .WorkingDirectory = Folder, .UseShellExecute = False, .RedirectStandardOutput = True}
+            .WorkingDirectory = Environment.CurrentDirectory, .UseShellExecute = False, .RedirectStandardOutput = True}
         Using child As Process = Process.Start(info)
             Dim captions = child.StandardOutput.ReadToEndAsync()
             Dim ended As Boolean = child.WaitForExit(60000)
