@@ -607,9 +607,9 @@ Public Class frmMain
 
     'USB interval selected
     Private Sub cboUSBInterval_SelectedValueChanged(sender As Object, e As EventArgs) Handles cboUSBInterval.SelectedValueChanged
-        ' Pads to two characters because InjectKeyStroke3 overwrites exactly two. The digits go in
-        ' unchanged, so interval 12 is written as "12", and the checksum reads that as hex 0x12.
-        txtUSBInterval.Text = cboUSBInterval.SelectedItem.ToString
+        ' Pads to two characters because InjectKeyStroke3 overwrites exactly two. The interval goes
+        ' in as a hex byte, so interval 12 is written as "0C", which the checksum reads as 0x0C.
+        txtUSBInterval.Text = Hex(cboUSBInterval.SelectedItem)
         If txtUSBInterval.Text.Length < 2 Then
             txtUSBInterval.Text = "0" + txtUSBInterval.Text
         End If

@@ -16,7 +16,7 @@ Public Class ConfigureTests
         PlugIn(DefaultHex)
         Using form = OpenForm()
             Call New Driver("cmdYes", "cboDefaultMode=2", "cboHEXorDEC=1", "cboUSBInterval=11", "cboReturn=1").RunOn(form)
-            Assert.Equal({"03", "01", "12", "01"}, {"txtDefaultMode", "txtHEXorDEC", "txtUSBInterval", "txtReturn"}.Select(Function(n) Find(Of TextBox)(form, n).Text))
+            Assert.Equal({"03", "01", "0C", "01"}, {"txtDefaultMode", "txtHEXorDEC", "txtUSBInterval", "txtReturn"}.Select(Function(n) Find(Of TextBox)(form, n).Text))
         End Using
     End Sub
 
@@ -33,7 +33,7 @@ Public Class ConfigureTests
             If i <> OptionLine Then Assert.Equal(shipped(i), flashed(i))
         Next
         Dim record = flashed(OptionLine)
-        Assert.Equal({"03", "01", "12", "01"}, optionBytes.Select(Function(b) DataByte(record, b)))
+        Assert.Equal({"03", "01", "0C", "01"}, optionBytes.Select(Function(b) DataByte(record, b)))
         Assert.Equal(0, ByteSum(record) Mod 256)
         Assert.Empty({"new.exe", "new.hex", "default.hex"}.Where(AddressOf File.Exists))
     End Sub
