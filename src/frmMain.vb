@@ -971,6 +971,8 @@ Public Class frmMain
             cmdDontKnow.Enabled = True
             cmdUpdateModule.Enabled = False
             cmdFlashDefault.Enabled = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
         'kill exe 
@@ -1154,6 +1156,8 @@ Public Class frmMain
             cmdFlashDefault.Enabled = False
             cboHEXorDEC.Enabled = False
             cboReturn.Enabled = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
         'kill exe
