@@ -908,8 +908,9 @@ Public Class frmMain
         'Embed exe resource file
         strPathToFile = Path.Combine(Application.StartupPath, "new.exe")
         dataArray = My.Resources.newexe
-        ' new.exe and default.hex are deleted at form load and after each run. This matters
-        ' because OpenOrCreate does not truncate a longer existing file.
+        ' new.exe and default.hex are deleted at form load and after each run, or at closing when
+        ' new.exe could not be started. This matters because OpenOrCreate does not truncate a
+        ' longer existing file.
         Dim fStream As New FileStream(strPathToFile, FileMode.OpenOrCreate)
         Dim binWriter As New BinaryWriter(fStream)
         binWriter.Write(dataArray)
