@@ -44,12 +44,12 @@ Public Class frmMain
         strDefultHexFile = ""
 
         inputRec = objIniFile.ReadLine
-        strDefultHexFile = inputRec + Chr(13) + Chr(10)
+        strDefultHexFile = inputRec + vbCrLf
 
         Do While inputRec IsNot Nothing
             'Process the record
             inputRec = objIniFile.ReadLine
-            strDefultHexFile = strDefultHexFile + inputRec + Chr(13) + Chr(10)
+            strDefultHexFile = strDefultHexFile + inputRec + vbCrLf
         Loop
         objIniFile.Close()
         objIniFile.Dispose()
@@ -405,7 +405,7 @@ Public Class frmMain
         ' program at once.
         Dim result As Integer
         If e.Control = True And e.KeyCode = Keys.F Then
-            result = MessageBox.Show("Do you wish to force flash your response device to the latest available firmware? To do this unplug and then replug your TTL 2 KEYS module whilst holding down the button." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Note: You are soley responsible for identifying your device and selecting the correct firmware." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Fabrikam Instruments cannot be held responsible for any subsequent damage or loss of functionality." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Do you wish to proceed?", "Forced Flash Mode", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning)
+            result = MessageBox.Show("Do you wish to force flash your response device to the latest available firmware? To do this unplug and then replug your TTL 2 KEYS module whilst holding down the button." & vbCrLf & vbCrLf & "Note: You are soley responsible for identifying your device and selecting the correct firmware." & vbCrLf & vbCrLf & "Fabrikam Instruments cannot be held responsible for any subsequent damage or loss of functionality." & vbCrLf & vbCrLf & "Do you wish to proceed?", "Forced Flash Mode", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning)
             Application.DoEvents()
             If result = DialogResult.Yes Then
                 cmdFlashDefault.Enabled = True
@@ -817,7 +817,7 @@ Public Class frmMain
                 lblCheckingStatus.ForeColor = Drawing.Color.Green
                 lblCheckingStatus.Text = strDeviceModel & " " & strDeviceVersion
                 lblCheckingStatus.Refresh()
-                MessageBox.Show("Please unplug and then replug your TTL 2 KEYS module whilst holding down the button." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "Configure your TTL 2 KEYS module and then click on Update." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "Consult the instructions panel for more information.", "Configuration Status: TTL 2 KEYS module confirmed", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Please unplug and then replug your TTL 2 KEYS module whilst holding down the button." + vbCrLf + vbCrLf + "Configure your TTL 2 KEYS module and then click on Update." + vbCrLf + vbCrLf + "Consult the instructions panel for more information.", "Configuration Status: TTL 2 KEYS module confirmed", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 'Enable buttons
                 cmdNo.Enabled = False
