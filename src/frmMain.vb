@@ -7,7 +7,7 @@ Imports System.IO
 ''' </summary>
 Public Class frmMain
     'Form level declerations
-    Dim strDefultHexFile As String
+    Dim strDefaultHexFile As String
     Dim strNewButton1Hex As String
     Dim strCheckHexFile As String
     Dim strUSBKeyCodes(125) As String
@@ -41,24 +41,24 @@ Public Class frmMain
         Dim inputRec As String
 
         strContents = ""
-        strDefultHexFile = ""
+        strDefaultHexFile = ""
 
         inputRec = objIniFile.ReadLine
-        strDefultHexFile = inputRec + vbCrLf
+        strDefaultHexFile = inputRec + vbCrLf
 
         Do While inputRec IsNot Nothing
             'Process the record
             inputRec = objIniFile.ReadLine
-            strDefultHexFile = strDefultHexFile + inputRec + vbCrLf
+            strDefaultHexFile = strDefaultHexFile + inputRec + vbCrLf
         Loop
         objIniFile.Close()
         objIniFile.Dispose()
 
         ' The last loop pass appends Nothing plus CRLF, which leaves one CRLF too many. This
         ' removes it, so the text ends with the last real line's CRLF.
-        strDefultHexFile = Mid(strDefultHexFile, 1, Len(strDefultHexFile) - 2)
-        ' Only the view drops the final CRLF as well. strDefultHexFile keeps it.
-        rtfDefaultHexFile.Text = Mid(strDefultHexFile, 1, Len(strDefultHexFile) - 2)
+        strDefaultHexFile = Mid(strDefaultHexFile, 1, Len(strDefaultHexFile) - 2)
+        ' Only the view drops the final CRLF as well. strDefaultHexFile keeps it.
+        rtfDefaultHexFile.Text = Mid(strDefaultHexFile, 1, Len(strDefaultHexFile) - 2)
 
     End Sub
     'Save changes to the file
@@ -81,7 +81,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Preview only. Puts "04" in place of the digits at positions 17898 and 17899 and shows the 40
-    ''' characters from 17888. strDefultHexFile is not changed, and LoadDefaultHexFile must run
+    ''' characters from 17888. strDefaultHexFile is not changed, and LoadDefaultHexFile must run
     ''' first.
     ''' </summary>
     Private Sub cmdCheck_Click(sender As Object, e As EventArgs) Handles cmdCheck.Click
@@ -89,12 +89,12 @@ Public Class frmMain
         Dim lngFirstByteAfterChecksum As Integer
 
 
-        strChecksumHex = Mid(strDefultHexFile, 17898, 2)
+        strChecksumHex = Mid(strDefaultHexFile, 17898, 2)
         lngFirstByteAfterChecksum = Val("&H" + strChecksumHex)
-        strNewButton1Hex = Mid(strDefultHexFile, 1, 17897)
+        strNewButton1Hex = Mid(strDefaultHexFile, 1, 17897)
         strNewButton1Hex += "04"
 
-        strNewButton1Hex = strNewButton1Hex + Mid(strDefultHexFile, 17897 + 3, Len(strDefultHexFile) - (17897 + 1) - 3)
+        strNewButton1Hex = strNewButton1Hex + Mid(strDefaultHexFile, 17897 + 3, Len(strDefaultHexFile) - (17897 + 1) - 3)
 
 
         rtfLeft.Text = strNewButton1Hex
@@ -129,22 +129,22 @@ Public Class frmMain
     'Inject new HEX into format
     Public Sub InjectKeyStroke3(ByVal lngKeyStrokeOffset As Long, strKeyStrokeHex As String)
         ' Replaces the two characters at positions lngKeyStrokeOffset + 1 and + 2 (1-based) with
-        ' strKeyStrokeHex and stores the result back in strDefultHexFile, so successive calls
+        ' strKeyStrokeHex and stores the result back in strDefaultHexFile, so successive calls
         ' accumulate. For example, offset 21177 keeps characters 1 to 21177, inserts the value,
         ' and resumes at 21180. Offsets count characters of the text as loaded, with two for each
         ' CRLF.
         Dim strFirstPartOfFile As String
         Dim strLastPartOfFile As String
 
-        strFirstPartOfFile = Mid(strDefultHexFile, 1, lngKeyStrokeOffset)
+        strFirstPartOfFile = Mid(strDefaultHexFile, 1, lngKeyStrokeOffset)
         rtfLeft.Text = strFirstPartOfFile
 
-        strLastPartOfFile = Mid(strDefultHexFile, lngKeyStrokeOffset + 3, Len(strDefultHexFile) - Len(strFirstPartOfFile) - 2)
+        strLastPartOfFile = Mid(strDefaultHexFile, lngKeyStrokeOffset + 3, Len(strDefaultHexFile) - Len(strFirstPartOfFile) - 2)
         rtfRight.Text = strLastPartOfFile
 
         strNewHexFile = strFirstPartOfFile & strKeyStrokeHex & strLastPartOfFile
         rtfLeft.Text = strNewHexFile
-        strDefultHexFile = strNewHexFile
+        strDefaultHexFile = strNewHexFile
     End Sub
 
     'Get checksum for line 3
@@ -158,7 +158,7 @@ Public Class frmMain
         Dim strLeft As String
         Dim strRight As String
 
-        strChecksumString = Mid(Mid(strDefultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 38)
+        strChecksumString = Mid(Mid(strDefaultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 38)
         txtChecksum.Text = strChecksumString
         lngChecksum = &H0 + _
                 Val("&H" & Mid(strChecksumString, 1, 2)) + _
@@ -191,13 +191,13 @@ Public Class frmMain
         End If
 
         lblChecksum.Text = strChecksumHex
-        strLeft = Mid(strDefultHexFile, 1, lngChecksumStart + 38)
+        strLeft = Mid(strDefaultHexFile, 1, lngChecksumStart + 38)
         rtfLeft.Text = strLeft
-        strRight = Mid(strDefultHexFile, lngChecksumStart + 41, Len(strDefultHexFile) - Len(strLeft) - 2)
+        strRight = Mid(strDefaultHexFile, lngChecksumStart + 41, Len(strDefaultHexFile) - Len(strLeft) - 2)
         rtfRight.Text = strRight
         strNewHexFile = strLeft & strChecksumHex & strRight
         rtfNewHexFile.Text = strNewHexFile
-        strDefultHexFile = strNewHexFile
+        strDefaultHexFile = strNewHexFile
 
     End Sub
 
@@ -212,7 +212,7 @@ Public Class frmMain
         Dim strLeft As String
         Dim strRight As String
 
-        strChecksumString = Mid(Mid(strDefultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 16)
+        strChecksumString = Mid(Mid(strDefaultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 16)
         txtChecksum.Text = strChecksumString
         lngChecksum = &H0 + _
                 Val("&H" & Mid(strChecksumString, 1, 2)) + _
@@ -233,13 +233,13 @@ Public Class frmMain
         End If
 
         lblChecksum.Text = strChecksumHex
-        strLeft = Mid(strDefultHexFile, 1, lngChecksumStart + 16)
+        strLeft = Mid(strDefaultHexFile, 1, lngChecksumStart + 16)
         rtfLeft.Text = strLeft
-        strRight = Mid(strDefultHexFile, lngChecksumStart + 19, Len(strDefultHexFile) - Len(strLeft) - 2)
+        strRight = Mid(strDefaultHexFile, lngChecksumStart + 19, Len(strDefaultHexFile) - Len(strLeft) - 2)
         rtfRight.Text = strRight
         strNewHexFile = strLeft & strChecksumHex & strRight
         rtfNewHexFile.Text = strNewHexFile
-        strDefultHexFile = strNewHexFile
+        strDefaultHexFile = strNewHexFile
     End Sub
 
     'Get checksum for line 3
@@ -253,7 +253,7 @@ Public Class frmMain
         Dim strLeft As String
         Dim strRight As String
 
-        strChecksumString = Mid(Mid(strDefultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 36)
+        strChecksumString = Mid(Mid(strDefaultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 36)
         txtChecksum.Text = strChecksumString
         lngChecksum = &H0 + _
                 Val("&H" & Mid(strChecksumString, 1, 2)) + _
@@ -284,13 +284,13 @@ Public Class frmMain
         End If
 
         lblChecksum.Text = strChecksumHex
-        strLeft = Mid(strDefultHexFile, 1, lngChecksumStart + 36)
+        strLeft = Mid(strDefaultHexFile, 1, lngChecksumStart + 36)
         rtfLeft.Text = strLeft
-        strRight = Mid(strDefultHexFile, lngChecksumStart + 39, Len(strDefultHexFile) - Len(strLeft) - 2)
+        strRight = Mid(strDefaultHexFile, lngChecksumStart + 39, Len(strDefaultHexFile) - Len(strLeft) - 2)
         rtfRight.Text = strRight
         strNewHexFile = strLeft & strChecksumHex & strRight
         rtfNewHexFile.Text = strNewHexFile
-        strDefultHexFile = strNewHexFile
+        strDefaultHexFile = strNewHexFile
     End Sub
 
     'Get checksum for line 3
@@ -307,7 +307,7 @@ Public Class frmMain
         Dim strLeft As String
         Dim strRight As String
 
-        strChecksumString = Mid(Mid(strDefultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 40)
+        strChecksumString = Mid(Mid(strDefaultHexFile, 1, lngChecksumEnd - 2), lngChecksumStart + 1, 40)
         txtChecksum.Text = strChecksumString
         lngChecksum = &H0 + _
                 Val("&H" & Mid(strChecksumString, 1, 2)) + _
@@ -347,14 +347,14 @@ Public Class frmMain
         ' The left part keeps everything up to the last summed digit, and the right part resumes
         ' after the two old checksum digits. The length given for the right part runs exactly to
         ' the end of the text.
-        strLeft = Mid(strDefultHexFile, 1, lngChecksumStart + 40)
+        strLeft = Mid(strDefaultHexFile, 1, lngChecksumStart + 40)
         rtfLeft.Text = strLeft
-        strRight = Mid(strDefultHexFile, lngChecksumStart + 43, Len(strDefultHexFile) - Len(strLeft) - 2)
+        strRight = Mid(strDefaultHexFile, lngChecksumStart + 43, Len(strDefaultHexFile) - Len(strLeft) - 2)
         rtfRight.Text = strRight
         strNewHexFile = strLeft & strChecksumHex & strRight
         rtfNewHexFile.Text = strNewHexFile
-        ' Later calls build on the patched text, because every helper reads strDefultHexFile.
-        strDefultHexFile = strNewHexFile
+        ' Later calls build on the patched text, because every helper reads strDefaultHexFile.
+        strDefaultHexFile = strNewHexFile
     End Sub
 
     Private Sub cmdDebug_Click(sender As Object, e As EventArgs) Handles cmdDebug.Click
@@ -763,21 +763,21 @@ Public Class frmMain
         End If
 
         'Check model number and get version number
-        Dim lngIdendifierOffset As Long
+        Dim lngIdentifierOffset As Long
         Dim strIdentifier As String
         Dim strDeviceModelNumberHex As String
 
-        lngIdendifierOffset = 0
+        lngIdentifierOffset = 0
         ' InStr is 1-based and returns 0 when the marker is absent, which the test below relies
         ' on. The identifier starts right after the 6 marker digits.
-        lngIdendifierOffset = InStr(strCheckHexFile, "2A2A2A")
+        lngIdentifierOffset = InStr(strCheckHexFile, "2A2A2A")
 
         'Check model number
-        If lngIdendifierOffset > 0 Then
+        If lngIdentifierOffset > 0 Then
             ' The 30 digits make 15 characters. The first 12 form the model, compared whole with
             ' strDefaultModel, and the last 3 form the version shown beside it.
-            strIdentifier = Mid(strCheckHexFile, lngIdendifierOffset + 6, 30)
-            strDeviceModelNumberHex = Mid(strCheckHexFile, lngIdendifierOffset + 30, 6)
+            strIdentifier = Mid(strCheckHexFile, lngIdentifierOffset + 6, 30)
+            strDeviceModelNumberHex = Mid(strCheckHexFile, lngIdentifierOffset + 30, 6)
 
             'Convert the hex to model and version characters
             lngAsciiCode = Val("&H" + Mid(strIdentifier, 1, 2))
@@ -1012,7 +1012,7 @@ Public Class frmMain
         ' current directory.
         Dim objIniFile As New StreamReader("check.hex")
         Dim strContents As String
-        Dim lngIdendifierOffset As Long
+        Dim lngIdentifierOffset As Long
         Dim strIdentifier As String
         Dim strDeviceModelNumberHex As String
         Dim lngAsciiChar As Integer
@@ -1043,11 +1043,11 @@ Public Class frmMain
         rtfNewHexFile.Text = strCheckHexFile
 
         'Check model number and get version number
-        lngIdendifierOffset = 0
-        lngIdendifierOffset = InStr(strCheckHexFile, "2A2A2A")
+        lngIdentifierOffset = 0
+        lngIdentifierOffset = InStr(strCheckHexFile, "2A2A2A")
 
-        strIdentifier = Mid(strCheckHexFile, lngIdendifierOffset + 6, 20)
-        strDeviceModelNumberHex = Mid(strCheckHexFile, lngIdendifierOffset + 26, 6)
+        strIdentifier = Mid(strCheckHexFile, lngIdentifierOffset + 6, 20)
+        strDeviceModelNumberHex = Mid(strCheckHexFile, lngIdentifierOffset + 26, 6)
 
         'Convert the hex to model and version characters
         lngAsciiChar = Val("&H" + Mid(strIdentifier, 1, 2))
