@@ -35,7 +35,7 @@ Public Class frmMain
         ' Rebuilds the text with CRLF after every line, whatever endings default.hex uses, so the
         ' fixed offsets elsewhere count each line as its length plus two. default.hex is opened
         ' in the startup folder, where cmdFlash_Click writes it.
-        Dim objIniFile As New StreamReader(Path.Combine(Application.StartupPath, "default.hex"))
+        Dim objHexFile As New StreamReader(Path.Combine(Application.StartupPath, "default.hex"))
         Dim strContents As String
 
         Dim inputRec As String
@@ -43,16 +43,16 @@ Public Class frmMain
         strContents = ""
         strDefaultHexFile = ""
 
-        inputRec = objIniFile.ReadLine
+        inputRec = objHexFile.ReadLine
         strDefaultHexFile = inputRec + vbCrLf
 
         Do While inputRec IsNot Nothing
             'Process the record
-            inputRec = objIniFile.ReadLine
+            inputRec = objHexFile.ReadLine
             strDefaultHexFile = strDefaultHexFile + inputRec + vbCrLf
         Loop
-        objIniFile.Close()
-        objIniFile.Dispose()
+        objHexFile.Close()
+        objHexFile.Dispose()
 
         ' The last loop pass appends Nothing plus CRLF, which leaves one CRLF too many. This
         ' removes it, so the text ends with the last real line's CRLF.
@@ -642,7 +642,7 @@ Public Class frmMain
         Dim dataArray As Byte()
         Dim strPathToFile As String
         Dim strDefaultModel As String
-        Dim objIniFile As StreamReader
+        Dim objHexFile As StreamReader
         Dim inputRec As String
         Dim lngAsciiCode As Integer
 
@@ -696,7 +696,7 @@ Public Class frmMain
             'Read HEX file after it has been unziped
             ' A check.exe that leaves no check.hex is reported by the same Catch, which then stops,
             ' as the failed read below does.
-            objIniFile = New StreamReader("check.hex")
+            objHexFile = New StreamReader("check.hex")
         Catch
             lblCheckingStatus.Text = ""
             lblCheckingStatus.Refresh()
@@ -724,7 +724,7 @@ Public Class frmMain
         strDeviceVersion = ""
         strCheckHexFile = ""
 
-        inputRec = objIniFile.ReadLine
+        inputRec = objHexFile.ReadLine
         ' Dropping the first 9 and the last 2 characters keeps only the data digits of a record.
         ' For example, a 43-character line leaves 32 digits, or 16 bytes. Records are joined with
         ' no separator, so strCheckHexFile becomes one continuous digit string.
@@ -734,7 +734,7 @@ Public Class frmMain
 
         Do While inputRec IsNot Nothing
             'Process the record
-            inputRec = objIniFile.ReadLine
+            inputRec = objHexFile.ReadLine
             ' Comparing a String with Nothing using <> compares it with "", so blank lines are
             ' skipped as well as the end of the file.
             If inputRec <> Nothing Then
@@ -743,8 +743,8 @@ Public Class frmMain
                 strCheckHexFile = strCheckHexFile & inputRec
             End If
         Loop
-        objIniFile.Close()
-        objIniFile.Dispose()
+        objHexFile.Close()
+        objHexFile.Dispose()
         rtfNewHexFile.Text = strCheckHexFile
 
         ' Fewer than 100 digits (50 bytes) is treated as a failed read. The buttons are reset and
@@ -1010,7 +1010,7 @@ Public Class frmMain
         ' Parses check.hex the same way as cmdYes_Click but with a shorter layout: 20 digits after
         ' the marker, giving 5 model and 5 version characters. check.hex must already be in the
         ' current directory.
-        Dim objIniFile As New StreamReader("check.hex")
+        Dim objHexFile As New StreamReader("check.hex")
         Dim strContents As String
         Dim lngIdentifierOffset As Long
         Dim strIdentifier As String
@@ -1024,22 +1024,22 @@ Public Class frmMain
         strDeviceVersion = ""
         strCheckHexFile = ""
 
-        inputRec = objIniFile.ReadLine
+        inputRec = objHexFile.ReadLine
         inputRec = Mid(inputRec, 10, inputRec.Length)
         inputRec = Mid(inputRec, 1, inputRec.Length - 2)
         strCheckHexFile = inputRec
 
         Do While inputRec IsNot Nothing
             'Process the record
-            inputRec = objIniFile.ReadLine
+            inputRec = objHexFile.ReadLine
             If inputRec <> Nothing Then
                 inputRec = Mid(inputRec, 10, inputRec.Length)
                 inputRec = Mid(inputRec, 1, inputRec.Length - 2)
                 strCheckHexFile = strCheckHexFile & inputRec
             End If
         Loop
-        objIniFile.Close()
-        objIniFile.Dispose()
+        objHexFile.Close()
+        objHexFile.Dispose()
         rtfNewHexFile.Text = strCheckHexFile
 
         'Check model number and get version number
