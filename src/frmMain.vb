@@ -36,11 +36,9 @@ Public Class frmMain
         ' fixed offsets elsewhere count each line as its length plus two. default.hex is opened
         ' in the startup folder, where cmdFlash_Click writes it.
         Dim objHexFile As New StreamReader(Path.Combine(Application.StartupPath, "default.hex"))
-        Dim strContents As String
 
         Dim inputRec As String
 
-        strContents = ""
         strDefaultHexFile = ""
 
         inputRec = objHexFile.ReadLine
@@ -85,12 +83,6 @@ Public Class frmMain
     ''' first.
     ''' </summary>
     Private Sub cmdCheck_Click(sender As Object, e As EventArgs) Handles cmdCheck.Click
-        Dim strChecksumHex As String
-        Dim lngFirstByteAfterChecksum As Integer
-
-
-        strChecksumHex = Mid(strDefaultHexFile, 17898, 2)
-        lngFirstByteAfterChecksum = Val("&H" + strChecksumHex)
         strNewButton1Hex = Mid(strDefaultHexFile, 1, 17897)
         strNewButton1Hex += "04"
 
@@ -638,7 +630,6 @@ Public Class frmMain
         ' Extracts check.exe, runs it, reads the check.hex left behind, and compares the model
         ' found there with strDefaultModel. Only a match enables the update, restore and option
         ' controls.
-        Dim strTextFile As String
         Dim dataArray As Byte()
         Dim strPathToFile As String
         Dim strDefaultModel As String
@@ -719,7 +710,6 @@ Public Class frmMain
         Catch
         End Try
 
-        strTextFile = ""
         strDeviceModel = ""
         strDeviceVersion = ""
         strCheckHexFile = ""
@@ -765,7 +755,6 @@ Public Class frmMain
         'Check model number and get version number
         Dim lngIdentifierOffset As Long
         Dim strIdentifier As String
-        Dim strDeviceModelNumberHex As String
 
         lngIdentifierOffset = 0
         ' InStr is 1-based and returns 0 when the marker is absent, which the test below relies
@@ -777,7 +766,6 @@ Public Class frmMain
             ' The 30 digits make 15 characters. The first 12 form the model, compared whole with
             ' strDefaultModel, and the last 3 form the version shown beside it.
             strIdentifier = Mid(strCheckHexFile, lngIdentifierOffset + 6, 30)
-            strDeviceModelNumberHex = Mid(strCheckHexFile, lngIdentifierOffset + 30, 6)
 
             'Convert the hex to model and version characters
             lngAsciiCode = Val("&H" + Mid(strIdentifier, 1, 2))
@@ -1011,15 +999,12 @@ Public Class frmMain
         ' the marker, giving 5 model and 5 version characters. check.hex must already be in the
         ' current directory.
         Dim objHexFile As New StreamReader("check.hex")
-        Dim strContents As String
         Dim lngIdentifierOffset As Long
         Dim strIdentifier As String
-        Dim strDeviceModelNumberHex As String
         Dim lngAsciiChar As Integer
 
         Dim inputRec As String
 
-        strContents = ""
         strDeviceModel = ""
         strDeviceVersion = ""
         strCheckHexFile = ""
@@ -1047,7 +1032,6 @@ Public Class frmMain
         lngIdentifierOffset = InStr(strCheckHexFile, "2A2A2A")
 
         strIdentifier = Mid(strCheckHexFile, lngIdentifierOffset + 6, 20)
-        strDeviceModelNumberHex = Mid(strCheckHexFile, lngIdentifierOffset + 26, 6)
 
         'Convert the hex to model and version characters
         lngAsciiChar = Val("&H" + Mid(strIdentifier, 1, 2))
