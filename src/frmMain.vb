@@ -412,7 +412,7 @@ Public Class frmMain
     End Sub
 
     'Form load
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Deletes leftover temp files from an earlier run before anything is extracted. It then
         ' fills the key table and option lists and sets the two-digit texts that cmdFlash_Click
         ' writes into the image.
